@@ -36,9 +36,9 @@ Public Module cDelay
     Private c As Single
 
     Sub RegularDoEvents()
-        If Timer() > c Then
+        If DateAndTime.Timer > c Then
             System.Windows.Forms.Application.DoEvents()
-            c = Timer() + 0.3
+            c = DateAndTime.Timer + 0.3
         End If
     End Sub
 

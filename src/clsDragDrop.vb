@@ -35,7 +35,7 @@ Public Class clsDragDrop
 
     Public Sub DragStartKeys(Form As Form, SourceList As SJList, Optional Effect As DragDropEffects = DragDropEffects.Move)
         Try
-            Dim sk(SourceList.RowCount() - 1) As String
+            Dim sk(SourceList.SelectedRows.Count - 1) As String
             Dim ct As Integer = 0
             For Each r As clsRow In SourceList.SelectedRows
                 sk(ct) = r.Key

@@ -82,6 +82,7 @@ Public Class frmList
             LVS.SortColumn = e.Column
             LVS.Order = SortOrder.Ascending
         End If
+        Me.ListView1.ListViewItemSorter = LVS
         Me.ListView1.Sort()
     End Sub
 

@@ -28,6 +28,12 @@ Public Module App
         End Get
     End Property
 
+    Public ReadOnly Property PathWithSlash As String
+        Get
+            Return Path & LibLorbetoWin.Globals.cSubs.SepChar
+        End Get
+    End Property
+
     Public Function Version() As String
         Return My.Application.Info.Version.ToString
     End Function

@@ -84,7 +84,9 @@ Public Class clsTheme
 
     Private Sub ApplyToMenuStrip(C As Control)
         Dim MS As MenuStrip = CType(C, MenuStrip)
-
+        For Each TS As ToolStripItem In MS.Items
+            Me.ApplyToToolStripItem(TS)
+        Next
     End Sub
 
     Private Sub ApplyToStatusStrip(C As Control)
@@ -164,8 +166,8 @@ Public Class clsTheme
             If cCol.Contains(ControlType) = False Then
                 Dim _colX As New clsColourItem
                 _colX.ControlName = C.GetType.ToString
-                _colX.FGColour = CType(C, Control).ForeColor
-                _colX.BGColour = CType(C, Control).BackColor
+                _colX.FGColour = C.ForeColor
+                _colX.BGColour = C.BackColor
                 cCol.Add(_colX, ControlType)
             End If
         Catch
@@ -186,7 +188,7 @@ Public Class clsTheme
                 End If
                 Dim strRows As String()
                 Dim strParts As String()
-                strRows = Split(ThemeData, vbNewLine)
+                strRows = Split(Replace(ThemeData, vbCr, ""), vbLf)
                 For r As Integer = 0 To strRows.Length - 1
                     strParts = Split(strRows(r), ",")
                     ' Rows without exactly three comma-separated parts are skipped, and for a
@@ -214,9 +216,9 @@ Public Class clsTheme
     Private Function ExtractColour(strColour As String) As Color
         Try
             Dim strParts As String()
-            strParts = Split(strColour, "/")
+            strParts = Split(Mid(strColour, InStr(strColour, ":") + 1), "/")
             If strParts.Length = 3 Then
-                ' For example, "240/240/240" gives an opaque Color.FromArgb(240, 240, 240).
+                ' For example, "BG:240/240/240" or "240/240/240" gives an opaque Color.FromArgb(240, 240, 240).
                 ' Non-numeric parts or values outside 0 to 255 throw to the caller.
                 Return Color.FromArgb(CInt(strParts(0)), CInt(strParts(1)), CInt(strParts(2)))
             Else
