@@ -218,7 +218,7 @@ Public Class clsTheme
             Dim strParts As String()
             strParts = Split(Mid(strColour, InStr(strColour, ":") + 1), "/")
             If strParts.Length = 3 Then
-                ' For example, "BG:240/240/240" or "240/240/240" gives an opaque Color.FromArgb(240, 240, 240).
+                ' For example, "240/240/240" gives an opaque Color.FromArgb(240, 240, 240).
                 ' Non-numeric parts or values outside 0 to 255 throw to the caller.
                 Return Color.FromArgb(CInt(strParts(0)), CInt(strParts(1)), CInt(strParts(2)))
             Else
