@@ -5,6 +5,14 @@ Imports LibLorbetoWin.PeldaTor
 Public Class SpeechTests
 
     ''' <summary>
+    ''' As in a WinForms program, the speech events come to this thread in order while it pumps
+    ''' messages (WaitFor), whichever context the test runner gives.
+    ''' </summary>
+    Public Sub New()
+        Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext)
+    End Sub
+
+    ''' <summary>
     ''' A talker whose SpeakingWord words and SpeakCompleted count are collected.
     ''' </summary>
     Private Class Heard
@@ -63,6 +71,7 @@ Public Class SpeechTests
         H.Talker.Say("a b c d e f g h")
         Assert.True(WaitFor(Function() H.Words.Count >= 1))
         H.Talker.Pause()
+        WaitFor(Function() False, 0.2)
         Dim HeldAt As Integer = H.Words.Count
         WaitFor(Function() False, 1)
         Assert.Equal(HeldAt, H.Words.Count)
