@@ -304,8 +304,8 @@ Namespace LibLorbetoControls.CustomControls
             If AllowMoving Then RaiseEvent StartFormMove()
         End Sub
 
-        ''' <summary>Whether a click adds to the selection: Ctrl is held. Overridable for tests.</summary>
-        Protected Overridable Function AddKeyDown() As Boolean
+        ''' <summary>Whether a click adds to the selection: Ctrl is held.</summary>
+        Private Function AddKeyDown() As Boolean
             Return (Control.ModifierKeys And Keys.Control) = Keys.Control
         End Function
 
