@@ -41,6 +41,7 @@ Public Class ServiceTests
         Assert.True(IO.File.Exists(App.App.PathWithSlash & App.App.ExeName))
         Assert.True(App.App.IsMono)
         Assert.Equal(Environment.MachineName, App.App.ComputerName)
+        Assert.Equal(Reflection.Assembly.GetEntryAssembly.GetName.Version.ToString, App.App.Version)
     End Sub
 
     <Fact>
