@@ -7,10 +7,6 @@ Imports LibLorbetoControls.CustomControls
 ''' </summary>
 Public Class DragTests
 
-    Private Shared Sub XDo(ByVal Args As String)
-        Process.Start("xdotool", Args).WaitForExit()
-    End Sub
-
     Private Shared Function NewForm(ByVal Source As Control) As Form
         Dim F As New Form With {.StartPosition = FormStartPosition.Manual, .Bounds = New Rectangle(0, 0, 400, 300)}
         Source.Bounds = New Rectangle(0, 40, 200, 260)

@@ -37,11 +37,6 @@ Public Class ListWindowTests
         L2.Dispose()
     End Sub
 
-    Private Shared Sub XDo(ByVal Args As String)
-        Process.Start("xdotool", Args).WaitForExit()
-        WaitFor(Function() False, 0.2)
-    End Sub
-
     <Fact>
     Public Sub DraggingTheTitleOrTheGridMovesTheWindow()
         Dim L As frmList = NewList("move")
@@ -49,9 +44,9 @@ Public Class ListWindowTests
         L.Location = New Point(100, 100)
         WaitFor(Function() False, 0.2)
         Dim Grip As Point = L.PointToScreen(New Point(20, 10))
-        XDo("mousemove " & Grip.X & " " & Grip.Y & " mousedown 1")
-        XDo("mousemove " & (Grip.X + 50) & " " & (Grip.Y + 30))
-        XDo("mouseup 1")
+        XDo("mousemove " & Grip.X & " " & Grip.Y & " mousedown 1", 0.2)
+        XDo("mousemove " & (Grip.X + 50) & " " & (Grip.Y + 30), 0.2)
+        XDo("mouseup 1", 0.2)
         Assert.Equal(New Point(150, 130), L.Location)
         L.Dispose()
 
@@ -60,9 +55,9 @@ Public Class ListWindowTests
         W.Location = New Point(100, 100)
         WaitFor(Function() False, 0.2)
         Grip = W.PointToScreen(New Point(20, 40))
-        XDo("mousemove " & Grip.X & " " & Grip.Y & " mousedown 1")
-        XDo("mousemove " & (Grip.X - 40) & " " & (Grip.Y + 20))
-        XDo("mouseup 1")
+        XDo("mousemove " & Grip.X & " " & Grip.Y & " mousedown 1", 0.2)
+        XDo("mousemove " & (Grip.X - 40) & " " & (Grip.Y + 20), 0.2)
+        XDo("mouseup 1", 0.2)
         Assert.Equal(New Point(60, 120), W.Location)
         W.Dispose()
     End Sub

@@ -34,6 +34,14 @@ Friend Module TestHelpers
         Return Done()
     End Function
 
+    ''' <summary>
+    ''' Runs xdotool (the real mouse under X), then pumps messages for SettleSeconds.
+    ''' </summary>
+    Friend Sub XDo(ByVal Args As String, Optional ByVal SettleSeconds As Double = 0)
+        Process.Start("xdotool", Args).WaitForExit()
+        If SettleSeconds > 0 Then WaitFor(Function() False, SettleSeconds)
+    End Sub
+
     Friend Function Child(ByVal F As Form, ByVal Name As String) As Control
         Return F.Controls.Find(Name, True)(0)
     End Function
