@@ -10,13 +10,14 @@ Public Class frmExample
     Private Buttons As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .FlowDirection = FlowDirection.TopDown}
     Private Talker As New PeldaTor.clsTalker
     Private Grid As frmWindow
+    Private Voices As New frmSpeechConfig
 
     Public Sub New()
         Text = "LibLorbetoWin example"
         ClientSize = New Size(240, 220)
         Controls.Add(Buttons)
         AddButton("Theme...", Sub() If New frmThemePicker().ShowDialog(Me) = DialogResult.OK Then Call New RenreVel.clsTheme().ApplyTheme())
-        AddButton("Voice settings...", Sub() Call New frmSpeechConfig().ShowDialog(Me))
+        AddButton("Voice settings...", Sub() Voices.Show())
         AddButton("Say a line", Sub() Talker.Say("Hello from the library."))
         AddButton("Floating list", AddressOf ShowGrid)
         AddButton("Password...", AddressOf AskPassword)
