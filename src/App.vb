@@ -16,8 +16,7 @@ Public Class App
 
     Public Shared ReadOnly Property PathWithSlash As String
         Get
-            Return System.IO.Path.Combine( _
-            My.Application.Info.DirectoryPath, cSubs.SepChar)
+            Return My.Application.Info.DirectoryPath & cSubs.SepChar
 
         End Get
     End Property

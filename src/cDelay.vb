@@ -36,7 +36,9 @@ Public Module cDelay
     Private c As Single
 
     Sub RegularDoEvents()
-        If DateAndTime.Timer > c Then
+        ' The seconds-since-midnight counter restarts at midnight, so a reading below the last one
+        ' also pumps.
+        If DateAndTime.Timer > c OrElse DateAndTime.Timer < c - 1 Then
             System.Windows.Forms.Application.DoEvents()
             c = DateAndTime.Timer + 0.3
         End If

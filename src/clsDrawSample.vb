@@ -18,6 +18,8 @@ Public Class clsDrawSample
         ' Text starts one pixel in from the top-left corner.
         g.DrawString(strText, F, br, 1, 1)
         g.Dispose()
+        br.Dispose()
+        If P.Image IsNot Nothing Then P.Image.Dispose()
         P.Image = bmp
 
     End Sub
@@ -36,6 +38,8 @@ Public Class clsDrawSample
         g.SmoothingMode = SmoothingMode.HighQuality
         g.DrawString(strText, F, br, 1, 1)
         g.Dispose()
+        br.Dispose()
+        If P.Image IsNot Nothing Then P.Image.Dispose()
         P.Image = bmp
 
     End Sub

@@ -19,6 +19,7 @@ Public Class clsPassword
                 ' Remember changes only on confirmation.
                 Remember = frmPW.Remember
             End If
+            frmPW.Dispose()
         Catch ex As Exception
             cLog.AddAction(ex, System.Reflection.MethodInfo.GetCurrentMethod)
         End Try

@@ -46,7 +46,8 @@ Public Class clsUIFont
         End Get
         Set(value As Font)
             ' Settings are written before the font is built, so they are saved even if
-            ' construction fails.
+            ' construction fails. Init runs first, so a later read keeps the font set here.
+            If Not Initialised Then Init()
             cSettings.sSet("FormFont", value.Name)
             cSettings.sSet("UIFontSize", value.Size)
             Try

@@ -91,7 +91,7 @@ Public Class frmList
     End Sub
 
     Private Sub frmList_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        e.Cancel = True
+        If e.CloseReason = CloseReason.UserClosing Then e.Cancel = True
         SaveAndHide()
     End Sub
     Public Sub RestoreColumnWidths()

@@ -40,6 +40,7 @@ Public Class frmThemePicker
             End If
             SelectCurrentTheme()
         Catch ex As Exception
+            SelectCurrentTheme()
         End Try
     End Sub
     Private Function ThemeFolder() As String

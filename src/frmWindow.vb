@@ -186,9 +186,9 @@ Public Class frmWindow
         Me.Visible = False
     End Sub
     Private Sub frmWindow_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        ' Cancelling keeps the instance alive so it can be shown again with ShowAndRestore instead
-        ' of being rebuilt.
-        e.Cancel = True
+        ' Cancelling a user close keeps the instance alive so it can be shown again with
+        ' ShowAndRestore instead of being rebuilt. Application exit and shutdown go ahead.
+        If e.CloseReason = CloseReason.UserClosing Then e.Cancel = True
         SaveAndHide()
     End Sub
 

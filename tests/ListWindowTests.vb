@@ -26,6 +26,8 @@ Public Class ListWindowTests
         L.ListView1.Columns(0).Width = 123
         L.Close()
         Assert.False(L.Visible)
+        Assert.False(L.IsDisposed)
+        Assert.False(CloseCancelled(L, CloseReason.ApplicationExitCall))
         L.Dispose()
 
         Dim L2 As frmList = NewList(Name)
@@ -146,6 +148,7 @@ Public Class ListWindowTests
         Assert.False(W.Visible)
         W.ShowAndRestore()
         Assert.True(W.Visible)
+        Assert.False(CloseCancelled(W, CloseReason.WindowsShutDown))
         W.Dispose()
 
         Dim W2 As New frmWindow(Name)

@@ -42,6 +42,16 @@ Friend Module TestHelpers
         If SettleSeconds > 0 Then WaitFor(Function() False, SettleSeconds)
     End Sub
 
+    ''' <summary>
+    ''' Raises F's FormClosing for Reason, as application exit or shutdown does (Application.Exit
+    ''' itself would end every later test's message loop); returns whether F cancelled it.
+    ''' </summary>
+    Friend Function CloseCancelled(ByVal F As Form, ByVal Reason As CloseReason) As Boolean
+        Dim E As New FormClosingEventArgs(Reason, False)
+        GetType(Form).GetMethod("OnFormClosing", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(F, {E})
+        Return E.Cancel
+    End Function
+
     Friend Function Child(ByVal F As Form, ByVal Name As String) As Control
         Return F.Controls.Find(Name, True)(0)
     End Function

@@ -52,6 +52,7 @@ Public Class clsListen
             ' phrase and Start or Cont must be called again. Calling it while a recognition is
             ' already running throws, and the Catch turns that into a no-op.
             Listener.RecognizeAsync()
+            RaiseEvent StateChanged(ListenState.Listening)
         Catch ex As Exception
 
         End Try
@@ -132,7 +133,7 @@ Public Class clsListen
     End Sub
 
     Private Sub Listener_RecognizeCompleted(ByVal sender As Object, ByVal e As System.Speech.Recognition.RecognizeCompletedEventArgs) Handles Listener.RecognizeCompleted
-
+        RaiseEvent StateChanged(ListenState.Stopped)
     End Sub
 
     Private Sub Listener_SpeechRecognitionRejected(ByVal sender As Object, ByVal e As System.Speech.Recognition.SpeechRecognitionRejectedEventArgs) Handles Listener.SpeechRecognitionRejected

@@ -251,12 +251,13 @@ Public Class clsTalker
 
     Private Sub SetPitch(NewValue As Integer)
 
+        Dim AudioPaused As Boolean
         Try
-            Dim AudioPaused As Boolean
             AudioPaused = PauseIfNeeded()
             Me.Voice1.Rate = NewValue
             If AudioPaused Then Cont()
         Catch e As Exception
+            If AudioPaused Then Cont()
             cLog.AddAction(e, Reflection.MethodBase.GetCurrentMethod)
         End Try
     End Sub
