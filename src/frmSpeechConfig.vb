@@ -14,8 +14,8 @@ Partial Public Class frmSpeechConfig
     ''' such as application exit, close it for real.
     ''' </summary>
     Private Sub frmConfig_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
-        cSettings.sSet("SpeechVoice", cmbEngine.Text)
-        cSettings.sSet("SpeechSpeed", TrackBarSpeed.Value)
+        cSettings.sSet(PeldaTor.SpeechVoiceSettingName, cmbEngine.Text)
+        cSettings.sSet(PeldaTor.SpeechSpeedSettingName, TrackBarSpeed.Value)
         DialogResult = Windows.Forms.DialogResult.OK
         If e.CloseReason = CloseReason.UserClosing Then
             e.Cancel = True
@@ -26,8 +26,8 @@ Partial Public Class frmSpeechConfig
     Private Sub frmConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Talker.FillEngine(cmbEngine)
-            SetToVoice(cSettings.sGet("SpeechVoice", Talker.DefaultVoice))
-            SetToPitch(CInt(cSettings.sGet("SpeechSpeed", Talker.DefaultSpeed)))
+            SetToVoice(cSettings.sGet(PeldaTor.SpeechVoiceSettingName, Talker.DefaultVoice))
+            SetToPitch(cSettings.sGet(PeldaTor.SpeechSpeedSettingName, Talker.DefaultSpeed))
         Catch ex As Exception
             Throw ex
         End Try

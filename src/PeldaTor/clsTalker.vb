@@ -123,10 +123,10 @@ Public Class clsTalker
                 Me.Voice1.SpeakAsyncCancelAll()
             End If
 
-            SetVoice(cSettings.sGet("SpeechVoice", Me.DefaultVoice))
+            SetVoice(cSettings.sGet(SpeechVoiceSettingName, Me.DefaultVoice))
             ' The saved speed goes to SetPitch, which sets Rate. A value outside the synthesizer's
             ' -10 to 10 range is logged there and leaves the rate unchanged.
-            SetPitch(CInt(cSettings.sGet("SpeechSpeed", Me.DefaultSpeed)))
+            SetPitch(cSettings.sGet(SpeechSpeedSettingName, Me.DefaultSpeed))
         Catch e As Exception
             cLog.AddAction(e, Reflection.MethodBase.GetCurrentMethod)
         End Try
