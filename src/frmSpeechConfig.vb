@@ -13,7 +13,7 @@ Partial Public Class frmSpeechConfig
     ''' Saving and hiding on user close keeps this instance alive for reuse; other close reasons,
     ''' such as application exit, close it for real.
     ''' </summary>
-    Private Sub frmConfig_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub frmSpeechConfig_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         cSettings.sSet(PeldaTor.SpeechVoiceSettingName, cmbEngine.Text)
         cSettings.sSet(PeldaTor.SpeechSpeedSettingName, TrackBarSpeed.Value)
         DialogResult = Windows.Forms.DialogResult.OK
@@ -23,7 +23,7 @@ Partial Public Class frmSpeechConfig
         End If
     End Sub
 
-    Private Sub frmConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSpeechConfig_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
             Talker.FillEngine(cmbEngine)
             SetToVoice(cSettings.sGet(PeldaTor.SpeechVoiceSettingName, Talker.DefaultVoice))
@@ -48,7 +48,7 @@ Partial Public Class frmSpeechConfig
         Try : TrackBarSpeed.Value = NewSpeed : Catch ex As Exception : End Try
     End Sub
 
-    Private Sub TrackBar1_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBarSpeed.Scroll
+    Private Sub TrackBarSpeed_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBarSpeed.Scroll
         ' Scroll fires only on user input, so SetToPitch never raises ChangedPitch.
         RaiseEvent ChangedPitch(TrackBarSpeed.Value)
     End Sub

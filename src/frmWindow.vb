@@ -225,7 +225,7 @@ Public Class frmWindow
     ''' <summary>
     ''' Dragging in the list moves the whole window, which matters when the border is hidden.
     ''' </summary>
-    Private Sub List1_StartMove() Handles List1.StartFormMove
+    Private Sub List1_StartFormMove() Handles List1.StartFormMove
         cFormSubs.StartMove(Me)
     End Sub
 
