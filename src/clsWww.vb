@@ -34,8 +34,7 @@ Public Class clsWww
     ''' becomes "a.example/x".
     ''' </summary>
     Public Function CombineAndCleanURL(ByVal URLToClean As String) As String
-        Dim Clean As String = Replace(Replace(Replace(Replace(URLToClean, vbCr, ""), vbLf, ""), vbTab, ""), " ", "")
-        Return Clean
+        Return Replace(Replace(Replace(Replace(URLToClean, vbCr, ""), vbLf, ""), vbTab, ""), " ", "")
     End Function
 
     Public Sub ShowWhyFree()
@@ -49,16 +48,14 @@ Public Class clsWww
         WebSiteVisit(LorbetoComAuURL & Page)
     End Sub
     Public Function GenDetailsLink(ByVal Progname As String, ByVal Beta As Boolean) As String
-        Dim DataURL As String = LorbetoComURL & "versions/" & Progname & BetaString(Beta) & "_details.txt"
-        Return DataURL
+        Return LorbetoComURL & "versions/" & Progname & BetaString(Beta) & "_details.txt"
     End Function
     ''' <summary>
     ''' Progname "Tool" with Beta True gives "versions/ToolBeta_current.txt" under the site root,
     ''' and with Beta False gives "versions/Tool_current.txt".
     ''' </summary>
     Public Function GenVersionLink(ByVal Progname As String, ByVal Beta As Boolean) As String
-        Dim DataURL As String = LorbetoComURL & "versions/" & Progname & BetaString(Beta) & "_current.txt"
-        Return DataURL
+        Return LorbetoComURL & "versions/" & Progname & BetaString(Beta) & "_current.txt"
     End Function
 
     Private Function BetaString(ByVal Beta As Boolean) As String

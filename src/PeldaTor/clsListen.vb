@@ -69,8 +69,7 @@ Public Class clsListen
 
     Private Sub Listen1_SpeechRecognized(ByVal sender As Object, ByVal e As System.Speech.Recognition.SpeechRecognizedEventArgs) Handles Listen1.SpeechRecognized
         Try
-            Dim RR As System.Speech.Recognition.RecognitionResult = e.Result
-            RaiseEvent SpeechRecognized(RR.Text)
+            RaiseEvent SpeechRecognized(e.Result.Text)
         Catch ex As Exception
 
         End Try

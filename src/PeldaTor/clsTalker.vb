@@ -1,6 +1,4 @@
-Imports System.web
 Imports System.Speech.Synthesis
-Imports System.Collections.ObjectModel
 Imports System.Windows.Forms
 Imports LibLorbeto.Compat
 Imports LibLorbetoWin.Globals
@@ -201,11 +199,9 @@ Public Class clsTalker
     End Sub
 
     Public Sub FillEngine(Combo1 As ComboBox)
-        Dim OV As ReadOnlyCollection(Of InstalledVoice)
         Try
-            OV = Me.Voice1.GetInstalledVoices
             Combo1.Items.Clear()
-            For Each v As InstalledVoice In OV
+            For Each v As InstalledVoice In Me.Voice1.GetInstalledVoices
                 Combo1.Items.Add(v.VoiceInfo.Name)
             Next
         Catch e As Exception
