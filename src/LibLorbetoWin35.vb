@@ -177,8 +177,8 @@ Public Class clsThemeNew
             ElseIf TypeOf C Is ContextMenuStrip Then
                 ApplyToMenu(CType(C, ToolStrip))
             ElseIf TypeOf C Is GroupBox Then
-                CType(C, GroupBox).ForeColor = MenuFG
-                CType(C, GroupBox).BackColor = ControlBG
+                C.ForeColor = MenuFG
+                C.BackColor = ControlBG
             Else
                 ' If WindowText and ControlText share an ARGB, the first test wins and TextFG is
                 ' used.
@@ -227,11 +227,7 @@ Public Class clsThemeNew
                 If TypeOf TI Is ToolStripMenuItem Then
                     ApplyToSubmenus(CType(TI, ToolStripMenuItem))
                 ElseIf TypeOf TI Is ToolStripItem Then
-                    If TypeOf TI Is ToolStripSeparator Then
-                        ApplyToToolStrip(CType(TI, ToolStripItem))
-                    Else
-                        ApplyToToolStrip(CType(TI, ToolStripItem))
-                    End If
+                    ApplyToToolStrip(CType(TI, ToolStripItem))
                 End If
             Next
             T.ForeColor = MenuFG

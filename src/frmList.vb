@@ -53,7 +53,7 @@ Public Class frmList
     End Sub
     Private Sub frmList_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Overrides any colours set in the designer.
-        Me.BackColor = Color.FromArgb(0, 0, 0)
+        Me.BackColor = Color.Black
         Me.ListView1.BackColor = Color.Black
     End Sub
 
